@@ -1,7 +1,5 @@
 Imports System.IO
 Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports System.Windows.Forms
 Imports Xunit
@@ -11,44 +9,21 @@ Public Class PlayerTests
 
     Private ReadOnly temp As String = Path.Combine(Path.GetTempPath(), "player-test-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly track As String = Path.Combine(temp, "MEDIA-DOWNLOAD-LIST2", "42")
-    Private ReadOnly output As New Text.StringBuilder
-    Private player As Process
+    Private player As Child
 
     Public Sub New()
         Directory.CreateDirectory(track)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If player IsNot Nothing AndAlso Not player.HasExited Then player.Kill()
+        player?.Dispose()
         Directory.Delete(temp, True)
     End Sub
 
     ''' <summary>Starts the harness with the command line the larger program gives Player.exe.</summary>
     Private Sub Start(title As String, length As String)
-        Dim info As New ProcessStartInfo("mono", """" & New Uri(GetType(Harness).Assembly.CodeBase).LocalPath & """ ""42---TITLE---" & title & "---TITLE---" & length & """")
-        info.UseShellExecute = False
-        info.RedirectStandardOutput = True
-        info.EnvironmentVariables("temp") = temp
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-        player = Process.Start(info)
-        AddHandler player.OutputDataReceived, Sub(s, e)
-                                                  SyncLock output
-                                                      output.AppendLine(e.Data)
-                                                  End SyncLock
-                                              End Sub
-        player.BeginOutputReadLine()
+        player = New Child("42---TITLE---" & title & "---TITLE---" & length, temp)
     End Sub
-
-    ''' <summary>Waits up to 20 seconds for a line of the harness that matches the pattern.</summary>
-    Private Function Shows(pattern As String) As Boolean
-        For i = 1 To 200
-            SyncLock output
-                If Regex.IsMatch(output.ToString(), pattern, RegexOptions.Multiline) Then Return True
-            End SyncLock
-            Thread.Sleep(100)
-        Next
-        Return False
-    End Function
 
     ''' <summary>Writes the link files as the larger program does, 1.txt last.</summary>
     Private Sub WriteLinks(url As String)
@@ -57,17 +32,10 @@ Public Class PlayerTests
         File.WriteAllText(Path.Combine(track, "1.txt"), url & vbCrLf)
     End Sub
 
-    Private Shared Function FreePort() As Integer
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        FreePort = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-    End Function
-
     <Fact>
     Public Sub OpenShowsDecodedTitleWhileConnecting()
         Start("Rock%20%26amp%3B%20Roll", "245")
-        Assert.True(Shows("^shown: Connecting to host, please wait\.\.\. \| Rock & Roll\r?$"))
+        player.Shows("^shown: Connecting to host, please wait\.\.\. \| Rock & Roll\r?$")
     End Sub
 
     <Fact>
@@ -75,7 +43,7 @@ Public Class PlayerTests
         ' MPEG-1 layer III frames, 128 kbit/s at 44.1 kHz.
         Dim frame(416) As Byte
         frame(0) = &HFF : frame(1) = &HFB : frame(2) = &H90
-        Dim port = FreePort()
+        Dim port = Child.FreePort()
         Using server As New HttpListener
             server.Prefixes.Add("http://127.0.0.1:" & port & "/")
             server.Start()
@@ -88,7 +56,7 @@ Public Class PlayerTests
                                    End Sub, Nothing)
             Start("Song", "245")
             WriteLinks("http://127.0.0.1:" & port & "/videoplayback?id=42")
-            Assert.True(Shows("^title: Playing\.\.\. 128K kbits - 00:0\d/04:05 \| save True\r?$"))
+            player.Shows("^title: Playing\.\.\. 128K kbits - 00:0\d/04:05 \| save True\r?$")
         End Using
         Assert.False(File.Exists(Path.Combine(track, "3.txt")))
     End Sub
@@ -96,8 +64,8 @@ Public Class PlayerTests
     <Fact>
     Public Sub UnreachableUrlShowsError()
         Start("Song", "245")
-        WriteLinks("http://127.0.0.1:" & FreePort() & "/videoplayback")
-        Assert.True(Shows("^title: \[An error occured\]"))
+        WriteLinks("http://127.0.0.1:" & Child.FreePort() & "/videoplayback")
+        player.Shows("^title: \[An error occured\]")
     End Sub
 
     <Fact>
@@ -106,9 +74,9 @@ Public Class PlayerTests
             File.WriteAllText(Path.Combine(track, name), name)
         Next
         Start("Song", "245")
-        Assert.True(Shows("^shown: "))
-        Process.Start("xdotool", "search --sync --name ""^Connecting to host"" key --window %1 Escape").WaitForExit()
-        Assert.True(player.WaitForExit(20000))
+        player.Shows("^shown: ")
+        Child.PressEscape("^Connecting to host")
+        Assert.True(player.Process.WaitForExit(20000))
         Assert.False(Directory.Exists(track))
     End Sub
 
