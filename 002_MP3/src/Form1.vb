@@ -189,7 +189,7 @@ Public Class Form1
         Text = "Download completed"
         Dim number As Long = 0
         Dim tmp As String = ""
-        tmp = GetSetting("IMD", "IMD", "IMD", "IMD")
+        tmp = GetSetting("IMD", "IMD", "IMD", "0")
         If tmp = "" Then number = 0
         ' The count is kept in the user's VB settings; the prompt below fires only on the run
         ' where it becomes exactly 100.
