@@ -35,9 +35,10 @@ Public Class AxWindowsMediaPlayer
     End Property
 
     Private Sub Open()
-        Dim uri As New Uri(_url)
+        Dim uri As Uri = Nothing
         Dim kbps As Integer = 0
         Try
+            uri = New Uri(_url)
             Using stream As Stream = If(uri.IsFile, File.OpenRead(uri.LocalPath), New WebClient().OpenRead(uri))
                 Dim head As New MemoryStream(New BinaryReader(stream).ReadBytes(65536))
                 Dim frame As Mp3Frame = Mp3Frame.LoadFromStream(head, False)
