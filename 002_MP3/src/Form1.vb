@@ -86,10 +86,11 @@ Public Class Form1
     End Sub
 
     Sub DownloadFile(ByVal strURL As String, ByVal strDestination As String)
-        ' Created during Load on the UI thread, so progress events come back on that thread and
-        ' may update controls directly.
+        ' Created during Load on the UI thread, so progress and completion events come back on that
+        ' thread and may update controls directly.
         wc2 = New System.Net.WebClient
         AddHandler wc2.DownloadProgressChanged, AddressOf OnDownloadProgressChanged
+        AddHandler wc2.DownloadFileCompleted, AddressOf OnFileDownloadCompleted
         wc2.DownloadFileAsync(New Uri(strURL), strDestination)
     End Sub
 
@@ -101,11 +102,29 @@ Public Class Form1
     Private Sub OnDownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
         toplam = e.TotalBytesToReceive
         If e.BytesReceived = e.TotalBytesToReceive Then
-            ' This branch can be reached more than once; the processed flag makes sure the batch
-            ' file is written and started only one time.
+            ' The last bytes may not be written yet: the converter starts in OnFileDownloadCompleted,
+            ' once the download has ended and its file is closed.
             If processed = 0 Then ProgressBar1.Value = 90
             If processed = 0 Then Label4.Text = "90% - " & FormatNumber(e.TotalBytesToReceive / 1024 / 1024, 2) & " MB"
 
+            Exit Sub
+        End If
+        ' Example: 30 MB of 60 MB gives 90 * 0.5 = 45 percent; an unknown length (-1) leaves the bar.
+        If processed = 0 And e.TotalBytesToReceive > 0 Then ProgressBar1.Value = 90 * e.BytesReceived / e.TotalBytesToReceive
+        Label4.Text = ProgressBar1.Value & "% - " & FormatNumber(e.BytesReceived / 1024 / 1024, 2) & " MB of " & FormatNumber(e.TotalBytesToReceive / 1024 / 1024, 2) & " MB"
+    End Sub
+
+    ''' <summary>
+    ''' Raised once the download has ended and its file is closed: a failure is shown, a cancel by
+    ''' closing is left to the cleanup, and the complete file goes to the converter.
+    ''' </summary>
+    Private Sub OnFileDownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        If e.Cancelled Then Exit Sub
+        If Not e.Error Is Nothing Then
+            Label1.Text = "Download failed."
+            Text = "Download failed"
+            Label4.Text = e.Error.Message
+        Else
             If processed = 0 Then
                 processed = 1
 
@@ -144,17 +163,13 @@ Public Class Form1
                 End Select
                 ' Timer5 polls the .progress file once a second from now on.
                 Timer5.Start()
-                Label4.Text = "90% - " & FormatNumber(e.BytesReceived / 1024 / 1024, 2) & " MB of " & FormatNumber(e.TotalBytesToReceive / 1024 / 1024, 2) & " MB"
+                Label4.Text = "90% - " & FormatNumber(toplam / 1024 / 1024, 2) & " MB of " & FormatNumber(toplam / 1024 / 1024, 2) & " MB"
                 ProgressBar1.Value = 90
                 Label4.Text = "90%"
                 Label1.Text = "Preparing to convert..."
                 Text = "Preparing to convert..."
             End If
-            Exit Sub
         End If
-        ' Example: 30 MB of 60 MB gives 90 * 0.5 = 45 percent.
-        If processed = 0 Then ProgressBar1.Value = 90 * e.BytesReceived / e.TotalBytesToReceive
-        Label4.Text = ProgressBar1.Value & "% - " & FormatNumber(e.BytesReceived / 1024 / 1024, 2) & " MB of " & FormatNumber(e.TotalBytesToReceive / 1024 / 1024, 2) & " MB"
     End Sub
 
 

@@ -19,6 +19,7 @@ Public Class DownloaderTests
     Private ReadOnly port As Integer = Child.FreePort()
     Private ReadOnly sendRest As New ManualResetEventSlim
     Private downloader As Child
+    Private chunked As Boolean
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(list, "42"))
@@ -35,11 +36,11 @@ Public Class DownloaderTests
         Directory.Delete(temp, True)
     End Sub
 
-    ''' <summary>Serves 1 MB: the first half at once, the rest once the test lets it go.</summary>
+    ''' <summary>Serves 1 MB, with its length or chunked: the first half at once, the rest once the test lets it go.</summary>
     Private Sub Serve()
         Dim context = server.GetContext()
         Dim half(524287) As Byte
-        context.Response.ContentLength64 = 2 * half.Length
+        If chunked Then context.Response.SendChunked = True Else context.Response.ContentLength64 = 2 * half.Length
         context.Response.OutputStream.Write(half, 0, half.Length)
         context.Response.OutputStream.Flush()
         sendRest.Wait()
@@ -47,8 +48,8 @@ Public Class DownloaderTests
         context.Response.Close()
     End Sub
 
-    Private Sub Start()
-        downloader = New Child("http://127.0.0.1:" & port & "/videoplayback@@@@42@@@@My Song@@@@" & target & "@@@@1234@@@@245@@@@245", temp)
+    Private Sub Start(Optional url As String = Nothing)
+        downloader = New Child(If(url, "http://127.0.0.1:" & port & "/videoplayback") & "@@@@42@@@@My Song@@@@" & target & "@@@@1234@@@@245@@@@245", temp)
     End Sub
 
     Private Function TempFile(extension As String) As String
@@ -68,6 +69,21 @@ Public Class DownloaderTests
         downloader.Shows("^progress: 90%\r?$")
         downloader.Shows("^status: Converting to MP3 format\.\.\.\r?$")
         Assert.Equal(1048576, New FileInfo(TempFile(".mp4")).Length)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownLengthShowsMegabytesThenConverts()
+        chunked = True
+        Start()
+        downloader.Shows("^progress: 0% - 0\.50 MB of ")
+        sendRest.Set()
+        downloader.Shows("^status: Preparing to convert\.\.\.\r?$")
+    End Sub
+
+    <Fact>
+    Public Sub FailedDownloadIsShown()
+        Start("http://127.0.0.1:" & Child.FreePort() & "/videoplayback")
+        downloader.Shows("^status: Download failed\.\r?$")
     End Sub
 
     <Fact>
