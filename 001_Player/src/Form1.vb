@@ -19,7 +19,9 @@ Public Class Form1
         If Not Mid(LCase(Label3.Text), Len(Label3.Text) - 3, 4) = ".mp3" Then Label3.Text = Label3.Text & ".mp3"
         Dim rr = Split(IO.Path.GetTempPath, ":")(0) & ":\Internet Music Downloader\download_mp3.exe " & TextBox2.Text & "@@@@" & Label1.Text & "@@@@" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(ToolStripLabel1.Text, "\", "-"), "/", "-"), ":", "-"), "*", "-"), "?", "-"), """", "'"), "<", "-"), ">", "-"), "|", "-"), "@", "") & "@@@@" & Label3.Text & "@@@@" & now1 & "@@@@" & Label2.Text & "@@@@" & Label2.Text
 
+        Err.Clear()
         Shell(rr, AppWinStyle.NormalNoFocus)
+        If Err.Number <> 0 Then MsgBox("The MP3 downloader could not be started: " & Err.Description, MsgBoxStyle.Exclamation)
 
     End Sub
     Sub DownloadFile(ByVal strURL As String, ByVal strDestination As String)
@@ -115,6 +117,8 @@ Public Class Form1
                 TextBox4.Text = line
             End Using
 
+            Kill(Environ("temp") & "\MEDIA-DOWNLOAD-LIST2\" & Label1.Text & "\" & "1.txt")
+            Kill(Environ("temp") & "\MEDIA-DOWNLOAD-LIST2\" & Label1.Text & "\" & "2.txt")
             Kill(path)
             RmDir(Environ("temp") & "\MEDIA-DOWNLOAD-LIST2\" & Label1.Text)
 
