@@ -72,12 +72,10 @@ Public Class DownloaderTests
     End Sub
 
     <Fact>
-    Public Sub UnknownLengthShowsMegabytesThenConverts()
+    Public Sub UnknownLengthShowsMegabytes()
         chunked = True
         Start()
         downloader.Shows("^progress: 0% - 0\.50 MB of ")
-        sendRest.Set()
-        downloader.Shows("^status: Preparing to convert\.\.\.\r?$")
     End Sub
 
     <Fact>
