@@ -2,33 +2,33 @@ Imports System.IO
 Imports System.Web
 
 Public Class Form1
-    Dim wc2 As System.Net.WebClient
-    Dim now1 As String = ""
-    Dim hepsi1 As String = ""
+    Dim client As System.Net.WebClient
+    Dim downloadPrefix As String = ""
+    Dim lengthText As String = ""
     Private Sub AxWindowsMediaPlayer1_Enter(sender As Object, e As EventArgs)
 
 
     End Sub
 
-    Private Sub dialoggoster2()
+    Private Sub ShowSaveDialog()
 
-        Label3.Text = "" : Dim g = New Windows.Forms.SaveFileDialog : Dim lType As String = "MP3" : Dim result As Long
-        With g : On Error Resume Next : .FileName = "" : .DefaultExt = "." & lType : .FileName = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(ToolStripLabel1.Text, "\", "-"), "/", "-"), ":", "-"), "*", "-"), "?", "-"), """", "'"), "<", "-"), ">", "-"), "|", "-"), "@", "") : .OverwritePrompt = True : .ValidateNames = False : .Filter = "MP3 file|*.mp3" : .FilterIndex = 1 : .OverwritePrompt = True : .Title = "Save " & UCase(lType) & " as..." : .DefaultExt = "." & UCase(lType) : .AddExtension = True : End With
-        result = g.ShowDialog : If result = DialogResult.Cancel Then Exit Sub
-        Label3.Text = g.FileName : g = Nothing
+        Label3.Text = "" : Dim dialog = New Windows.Forms.SaveFileDialog : Dim lType As String = "MP3" : Dim result As Long
+        With dialog : On Error Resume Next : .FileName = "" : .DefaultExt = "." & lType : .FileName = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(ToolStripLabel1.Text, "\", "-"), "/", "-"), ":", "-"), "*", "-"), "?", "-"), """", "'"), "<", "-"), ">", "-"), "|", "-"), "@", "") : .OverwritePrompt = True : .ValidateNames = False : .Filter = "MP3 file|*.mp3" : .FilterIndex = 1 : .OverwritePrompt = True : .Title = "Save " & UCase(lType) & " as..." : .DefaultExt = "." & UCase(lType) : .AddExtension = True : End With
+        result = dialog.ShowDialog : If result = DialogResult.Cancel Then Exit Sub
+        Label3.Text = dialog.FileName : dialog = Nothing
         If Not Mid(LCase(Label3.Text), Len(Label3.Text) - 3, 4) = ".mp3" Then Label3.Text = Label3.Text & ".mp3"
-        Dim rr = Split(IO.Path.GetTempPath, ":")(0) & ":\Internet Music Downloader\download_mp3.exe " & TextBox2.Text & "@@@@" & Label1.Text & "@@@@" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(ToolStripLabel1.Text, "\", "-"), "/", "-"), ":", "-"), "*", "-"), "?", "-"), """", "'"), "<", "-"), ">", "-"), "|", "-"), "@", "") & "@@@@" & Label3.Text & "@@@@" & now1 & "@@@@" & Label2.Text & "@@@@" & Label2.Text
+        Dim commandLine = Split(IO.Path.GetTempPath, ":")(0) & ":\Internet Music Downloader\download_mp3.exe " & TextBox2.Text & "@@@@" & Label1.Text & "@@@@" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(ToolStripLabel1.Text, "\", "-"), "/", "-"), ":", "-"), "*", "-"), "?", "-"), """", "'"), "<", "-"), ">", "-"), "|", "-"), "@", "") & "@@@@" & Label3.Text & "@@@@" & downloadPrefix & "@@@@" & Label2.Text & "@@@@" & Label2.Text
 
         Err.Clear()
-        Shell(rr, AppWinStyle.NormalNoFocus)
+        Shell(commandLine, AppWinStyle.NormalNoFocus)
         If Err.Number <> 0 Then MsgBox("The MP3 downloader could not be started: " & Err.Description, MsgBoxStyle.Exclamation)
 
     End Sub
     Sub DownloadFile(ByVal strURL As String, ByVal strDestination As String)
-        wc2 = New System.Net.WebClient()
-        AddHandler wc2.DownloadProgressChanged, AddressOf OnDownloadProgressChanged
-        AddHandler wc2.DownloadFileCompleted, AddressOf OnFileDownloadCompleted
-        wc2.DownloadFileAsync(New System.Uri(strURL), strDestination)
+        client = New System.Net.WebClient()
+        AddHandler client.DownloadProgressChanged, AddressOf OnDownloadProgressChanged
+        AddHandler client.DownloadFileCompleted, AddressOf OnFileDownloadCompleted
+        client.DownloadFileAsync(New System.Uri(strURL), strDestination)
     End Sub
 
     Private Sub OnDownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
@@ -68,12 +68,12 @@ Public Class Form1
         ToolStripLabel1.Text = HttpUtility.HtmlDecode(HttpUtility.UrlDecode(Split(Command, "---TITLE---")(1)))
         AxWindowsMediaPlayer1.uiMode = "full"
         AxWindowsMediaPlayer1.stretchToFit = True
-        Dim a, b As Long
-        a = (Me.Width - Me.ClientSize.Width) / 2
-        b = Me.Height - Me.ClientSize.Height - 2 * a
+        Dim borderWidth, captionHeight As Long
+        borderWidth = (Me.Width - Me.ClientSize.Width) / 2
+        captionHeight = Me.Height - Me.ClientSize.Height - 2 * borderWidth
         ToolStrip1.Width = Me.ClientRectangle.Width + 4
         AxWindowsMediaPlayer1.Width = Me.ClientRectangle.Width + 4
-        Me.Height = b + AxWindowsMediaPlayer1.Height + ToolStrip1.Height + a + 2
+        Me.Height = captionHeight + AxWindowsMediaPlayer1.Height + ToolStrip1.Height + borderWidth + 2
         ToolStrip1.Top = -1
         ToolStrip1.Left = -2
         AxWindowsMediaPlayer1.Left = -1
@@ -142,14 +142,14 @@ Public Class Form1
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         On Error Resume Next
-        If Dir(IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\" & "downloading-" & now1 & "-" & Label1.Text & ".txt") = "" Then
+        If Dir(IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\" & "downloading-" & downloadPrefix & "-" & Label1.Text & ".txt") = "" Then
 
         Else
             Timer1.Stop()
             FileCopy(IO.Path.GetTempPath & "\MEDIA-DOWNLOAD-LIST2\downloading-" & Label1.Text & ".mp3", Label3.Text)
             Exit Sub
         End If
-        Using sr As StreamReader = New StreamReader(IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\" & "downloading-" & now1 & "-" & Label1.Text & "_.dat")
+        Using sr As StreamReader = New StreamReader(IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\" & "downloading-" & downloadPrefix & "-" & Label1.Text & "_.dat")
             Dim line As String
             line = sr.ReadToEnd()
 
@@ -161,9 +161,9 @@ Public Class Form1
 
     Private Sub SaveToolStripButton_Click(sender As Object, e As EventArgs) Handles SaveToolStripButton.Click
 
-        now1 = Date.Now.Hour & Date.Now.Minute & Date.Now.Second & Date.Now.Day & Date.Now.Month & Date.Now.Year
+        downloadPrefix = Date.Now.Hour & Date.Now.Minute & Date.Now.Second & Date.Now.Day & Date.Now.Month & Date.Now.Year
 
-        dialoggoster2()
+        ShowSaveDialog()
 
     End Sub
 
@@ -175,7 +175,7 @@ Public Class Form1
     Dim minutes1 As String
     Dim seconds1 As String
     Dim title3 As String
-    Dim hepsi As String
+    Dim positionText As String
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick
         On Error Resume Next
         nTimeInSeconds = AxWindowsMediaPlayer1.Ctlcontrols.currentPosition
@@ -201,11 +201,11 @@ Public Class Form1
         End If
 
         If hours1 = "00" Then
-            hepsi = minutes1 & ":" & seconds1
+            positionText = minutes1 & ":" & seconds1
         End If
 
         If Not hours1 = "00" Then
-            hepsi = hours1 & ":" & minutes1 & ":" & seconds1
+            positionText = hours1 & ":" & minutes1 & ":" & seconds1
         End If
         nTimeInSeconds = Label2.Text
         nHours = nTimeInSeconds \ 3600
@@ -230,17 +230,17 @@ Public Class Form1
         End If
 
         If hours1 = "00" Then
-            hepsi1 = minutes1 & ":" & seconds1
+            lengthText = minutes1 & ":" & seconds1
         End If
 
         If Not hours1 = "00" Then
-            hepsi1 = hours1 & ":" & minutes1 & ":" & seconds1
+            lengthText = hours1 & ":" & minutes1 & ":" & seconds1
         End If
         If InStr(Label4.Text, "videoplayback'") > 0 Then
 
-            Dim saatee As String : saatee = Split(Label4.Text, " ")(2)
+            Dim bitrate As String : bitrate = Split(Label4.Text, " ")(2)
 
-            Me.Text = "Playing... " & saatee & " kbits - " & hepsi & "/" & hepsi1
+            Me.Text = "Playing... " & bitrate & " kbits - " & positionText & "/" & lengthText
 
         Else
 
