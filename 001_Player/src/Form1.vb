@@ -174,7 +174,6 @@ Public Class Form1
     Dim hours1 As String
     Dim minutes1 As String
     Dim seconds1 As String
-    Dim title3 As String
     Dim positionText As String
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick
         On Error Resume Next
@@ -264,7 +263,7 @@ Public Class Form1
     End Sub
 
     Private Sub AxWindowsMediaPlayer1_StatusChange(sender As Object, e As EventArgs) Handles AxWindowsMediaPlayer1.StatusChange
-        Label4.Text = AxWindowsMediaPlayer1.status.ToString
+        Label4.Text = AxWindowsMediaPlayer1.status
 
     End Sub
 End Class
