@@ -9,7 +9,7 @@ Public Class Form1
    ByVal lpszShortPath As String, _
    ByVal cchBuffer As Int32) As Int32
 
-    Dim wc2 As System.Net.WebClient
+    Dim client As System.Net.WebClient
 
     Dim processed As Long = 0
     ''' <summary>
@@ -22,7 +22,7 @@ Public Class Form1
         ' Each delete may fail because the file is missing or still locked by the converter;
         ' errors are skipped and Timer3 repeats the sweep.
         On Error Resume Next
-        wc2.CancelAsync()
+        client.CancelAsync()
         System.IO.File.Delete(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp4")
         System.IO.File.Delete(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp3")
         System.IO.File.Delete(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & "_.dat")
@@ -57,7 +57,7 @@ Public Class Form1
         ' The id sent here is the same stored value that Timer1 increments after each completed
         ' download.
         WebBrowser2.Navigate(New Uri("http://www.sample-vendor.example/getfilesize.asp?musicID=" & System.Web.HttpUtility.UrlEncode(Split(Command, "@@@@")(1)) & "&id=" & id & "&l=" & System.Web.HttpUtility.UrlEncode(System.Globalization.CultureInfo.CurrentCulture.EnglishName) & "&lc=" & System.Web.HttpUtility.UrlEncode(System.Web.HttpUtility.HtmlEncode(System.Globalization.CultureInfo.CurrentCulture.DisplayName).Replace("&", "[AND]"))))
-        Dim tmm As String
+        Dim lengthText As String
         Dim totalSecondsL, hoursL, minutesL, secondsL As Long
         ' Splits the length into parts, e.g. 3725 gives 1 h, 2 min, 5 s and shows "01:02:05"; 245
         ' shows "04:05" because a zero hour part is dropped.
@@ -67,9 +67,9 @@ Public Class Form1
         If hoursL.ToString.Length = 1 Then hoursS = "0" & hoursL
         If minutesL.ToString.Length = 1 Then minutesS = "0" & minutesL
         If secondsL.ToString.Length = 1 Then secondsS = "0" & secondsL
-        If hoursS = "00" Then tmm = (minutesS & ":" & secondsS)
-        If hoursS <> "00" Then tmm = (hoursS & ":" & minutesS & ":" & secondsS)
-        Label1.Text = Label1.Text & " (" & tmm & ")"
+        If hoursS = "00" Then lengthText = (minutesS & ":" & secondsS)
+        If hoursS <> "00" Then lengthText = (hoursS & ":" & minutesS & ":" & secondsS)
+        Label1.Text = Label1.Text & " (" & lengthText & ")"
         ' Clears leftovers from an earlier run with the same prefix and id, so the progress file
         ' read later belongs to this conversion.
         Kill(System.IO.Path.GetTempPath & "\MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp4")
@@ -88,19 +88,19 @@ Public Class Form1
     Sub DownloadFile(ByVal strURL As String, ByVal strDestination As String)
         ' Created during Load on the UI thread, so progress and completion events come back on that
         ' thread and may update controls directly.
-        wc2 = New System.Net.WebClient
-        AddHandler wc2.DownloadProgressChanged, AddressOf OnDownloadProgressChanged
-        AddHandler wc2.DownloadFileCompleted, AddressOf OnFileDownloadCompleted
-        wc2.DownloadFileAsync(New Uri(strURL), strDestination)
+        client = New System.Net.WebClient
+        AddHandler client.DownloadProgressChanged, AddressOf OnDownloadProgressChanged
+        AddHandler client.DownloadFileCompleted, AddressOf OnFileDownloadCompleted
+        client.DownloadFileAsync(New Uri(strURL), strDestination)
     End Sub
 
-    Dim toplam As Long = 0
-    Dim cmd As String = ""
+    Dim totalBytes As Long = 0
+    Dim mp4Path As String = ""
     ''' <summary>
     ''' The download fills 0 to 90 percent of the bar; conversion fills the last 10.
     ''' </summary>
     Private Sub OnDownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
-        toplam = e.TotalBytesToReceive
+        totalBytes = e.TotalBytesToReceive
         If e.BytesReceived = e.TotalBytesToReceive Then
             ' The last bytes may not be written yet: the converter starts in OnFileDownloadCompleted,
             ' once the download has ended and its file is closed.
@@ -133,37 +133,37 @@ Public Class Form1
                 On Error Resume Next
                 ext = "mp3"
                 ' Quotes are removed because the batch file adds its own quotes around every path.
-                cmd = Replace(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp4", """", "")
-                Kill(Replace(cmd, ".mp4", ".bat"))
-                Dim gf As String
+                mp4Path = Replace(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp4", """", "")
+                Kill(Replace(mp4Path, ".mp4", ".bat"))
+                Dim cdLines As String
                 ' Extra "cd.." lines do nothing once the drive root is reached, so 24 of them
                 ' always end at the root, whatever the starting folder.
                 For i As Integer = 1 To 20
-                    gf = gf & ("cd.." & vbCrLf)
+                    cdLines = cdLines & ("cd.." & vbCrLf)
                 Next
                 ' "%" is doubled so the batch interpreter keeps it literally, and CR and LF are
                 ' removed so each path stays on its own command line.
-                Dim batchCmd As String = Replace(Replace(Replace(cmd, "%", "%%"), vbCr, ""), vbLf, "")
+                Dim batchMp4Path As String = Replace(Replace(Replace(mp4Path, "%", "%%"), vbCr, ""), vbLf, "")
                 Dim FileNumber As Integer = FreeFile()
-                FileOpen(FileNumber, Replace(cmd, ".mp4", ".bat"), OpenMode.Output)
+                FileOpen(FileNumber, Replace(mp4Path, ".mp4", ".bat"), OpenMode.Output)
                 ' conv.exe writes its progress to stderr, redirected to the .progress file that
                 ' Timer5 polls.
-                Print(FileNumber, gf & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd ""internet music downloader""" & vbCrLf & vbCrLf & "extract.exe """ & batchCmd & """    """ & Replace(batchCmd, ".mp4", ".wav") & """" & vbCrLf & "conv.exe """ & Replace(batchCmd, ".mp4", ".wav") & """    """ & Replace(batchCmd, ".mp4", ".mp3") & """ --preset studio 2>""" & Replace(batchCmd, ".mp4", ".progress") & """")
+                Print(FileNumber, cdLines & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd ""internet music downloader""" & vbCrLf & vbCrLf & "extract.exe """ & batchMp4Path & """    """ & Replace(batchMp4Path, ".mp4", ".wav") & """" & vbCrLf & "conv.exe """ & Replace(batchMp4Path, ".mp4", ".wav") & """    """ & Replace(batchMp4Path, ".mp4", ".mp3") & """ --preset studio 2>""" & Replace(batchMp4Path, ".mp4", ".progress") & """")
                 FileClose(FileNumber)
 
-                Select Case cmd
+                Select Case mp4Path
 
                     Case Else
-                        Dim tmp As String = Replace(cmd, ".mp4", ".bat")
-                        Dim path As String = Space(100)
+                        Dim batchPath As String = Replace(mp4Path, ".mp4", ".bat")
+                        Dim shortPath As String = Space(100)
                         ' The 8.3 short form gives Shell a path without spaces, so it needs no
                         ' quoting; size is the length written into the 100-character buffer.
-                        Dim size As Integer = GetShortPathName(tmp, path, 100)
-                        Shell(Microsoft.VisualBasic.Left(path, size), AppWinStyle.Hide)
+                        Dim size As Integer = GetShortPathName(batchPath, shortPath, 100)
+                        Shell(Microsoft.VisualBasic.Left(shortPath, size), AppWinStyle.Hide)
                 End Select
                 ' Timer5 polls the .progress file once a second from now on.
                 Timer5.Start()
-                Label4.Text = "90% - " & FormatNumber(toplam / 1024 / 1024, 2) & " MB of " & FormatNumber(toplam / 1024 / 1024, 2) & " MB"
+                Label4.Text = "90% - " & FormatNumber(totalBytes / 1024 / 1024, 2) & " MB of " & FormatNumber(totalBytes / 1024 / 1024, 2) & " MB"
                 ProgressBar1.Value = 90
                 Label4.Text = "90%"
                 Label1.Text = "Preparing to convert..."
@@ -202,20 +202,20 @@ Public Class Form1
         LinkLabel1.Visible = True
         Label1.Text = "Download completed."
         Text = "Download completed"
-        Dim number As Long = 0
-        Dim tmp As String = ""
-        tmp = GetSetting("IMD", "IMD", "IMD", "0")
-        If tmp = "" Then number = 0
+        Dim downloadCount As Long = 0
+        Dim storedCount As String = ""
+        storedCount = GetSetting("IMD", "IMD", "IMD", "0")
+        If storedCount = "" Then downloadCount = 0
         ' The count is kept in the user's VB settings; the prompt below fires only on the run
         ' where it becomes exactly 100.
-        number = CDbl(tmp) + 1
-        SaveSetting("IMD", "IMD", "IMD", number)
+        downloadCount = CDbl(storedCount) + 1
+        SaveSetting("IMD", "IMD", "IMD", downloadCount)
         Label4.Text = "100% - New size: " & FormatNumber(FileLen(Label6.Text) / 1024 / 1024, 2) & " MB"
         Button1.Enabled = True
         Beep()
-        If number = 100 Then
-            Dim xc As Integer = MsgBox("Congratulations!" & vbCrLf & vbCrLf & "You just downloaded your 100th music file with Internet Music Downloader." & vbCrLf & vbCrLf & "Would you consider supporting the development of Internet Music Downloader by submitting your comments about the program?" & vbCrLf & vbCrLf & "You can submit your comments by pressing YES below and then going to the 'Add Your Review' section on the page that will open.", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Internet Music Downloader")
-            If xc = vbYes Then
+        If downloadCount = 100 Then
+            Dim answer As Integer = MsgBox("Congratulations!" & vbCrLf & vbCrLf & "You just downloaded your 100th music file with Internet Music Downloader." & vbCrLf & vbCrLf & "Would you consider supporting the development of Internet Music Downloader by submitting your comments about the program?" & vbCrLf & vbCrLf & "You can submit your comments by pressing YES below and then going to the 'Add Your Review' section on the page that will open.", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Internet Music Downloader")
+            If answer = vbYes Then
                 Process.Start("http://sample-vendor.example/review.asp")
             End If
         End If
@@ -274,26 +274,26 @@ Public Class Form1
 
     Private Sub Timer5_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer5.Tick
         On Error Resume Next
-        Dim fs As String = Replace(cmd, ".mp4", ".progress")
+        Dim progressPath As String = Replace(mp4Path, ".mp4", ".progress")
         Dim FileNum As Integer
         Dim PosNum As Long
-        Dim MyString As String = ""
-        Dim MyStringB As Byte
+        Dim progressText As String = ""
+        Dim progressByte As Byte
         FileNum = FreeFile()
         ' Assign file number.
-        FileOpen(FileNum, fs, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
+        FileOpen(FileNum, progressPath, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
         ' Open file.
         For PosNum = LOF(FileNum) - 1437 To LOF(FileNum) - 1400
-            FileGet(FileNum, MyStringB, PosNum)
-            MyString = MyString & Chr(MyStringB)
+            FileGet(FileNum, progressByte, PosNum)
+            progressText = progressText & Chr(progressByte)
         Next
         FileClose(FileNum)
         ' The text before the first ")" with "%" removed is taken as the conversion percent.
-        Dim r As Object = Replace(Split(MyString, ")")(0), "%", "")
+        Dim percentText As Object = Replace(Split(progressText, ")")(0), "%", "")
         ' This marker in the window is treated as conversion finished.
-        If InStr(MyString, "|    0:00 ") > 0 Then
+        If InStr(progressText, "|    0:00 ") > 0 Then
             Timer5.Enabled = False
-            Kill(Replace(cmd, ".mp4", ".txt"))
+            Kill(Replace(mp4Path, ".mp4", ".txt"))
             ' Timer1 detects this copy through Dir on the target and then completes.
             FileCopy(System.IO.Path.GetTempPath & "\MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp3", Label6.Text)
 
@@ -304,9 +304,9 @@ Public Class Form1
             Timer1.Start()
         Else
             ' Example: a reading of 50 gives 10 * 50 / 100 = 5, so the bar shows 95 percent.
-            Dim yuz As Long = (10 * r) / 100
-            ProgressBar1.Value = yuz + 90
-            Label4.Text = yuz + 90 & "%"
+            Dim conversionPart As Long = (10 * percentText) / 100
+            ProgressBar1.Value = conversionPart + 90
+            Label4.Text = conversionPart + 90 & "%"
             Label1.Text = "Converting to MP3 format..."
             Text = "Converting..."
         End If
