@@ -128,10 +128,7 @@ Public Class Form1
             If processed = 0 Then
                 processed = 1
 
-                Dim ext As String
-
                 On Error Resume Next
-                ext = "mp3"
                 ' Quotes are removed because the batch file adds its own quotes around every path.
                 mp4Path = Replace(System.IO.Path.GetTempPath & "MEDIA-DOWNLOAD-LIST2\downloading-" & Split(Command, "@@@@")(4) & "-" & Split(Command, "@@@@")(1) & ".mp4", """", "")
                 Kill(Replace(mp4Path, ".mp4", ".bat"))
@@ -151,16 +148,12 @@ Public Class Form1
                 Print(FileNumber, cdLines & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd.." & vbCrLf & "cd ""internet music downloader""" & vbCrLf & vbCrLf & "extract.exe """ & batchMp4Path & """    """ & Replace(batchMp4Path, ".mp4", ".wav") & """" & vbCrLf & "conv.exe """ & Replace(batchMp4Path, ".mp4", ".wav") & """    """ & Replace(batchMp4Path, ".mp4", ".mp3") & """ --preset studio 2>""" & Replace(batchMp4Path, ".mp4", ".progress") & """")
                 FileClose(FileNumber)
 
-                Select Case mp4Path
-
-                    Case Else
-                        Dim batchPath As String = Replace(mp4Path, ".mp4", ".bat")
-                        Dim shortPath As String = Space(100)
-                        ' The 8.3 short form gives Shell a path without spaces, so it needs no
-                        ' quoting; size is the length written into the 100-character buffer.
-                        Dim size As Integer = GetShortPathName(batchPath, shortPath, 100)
-                        Shell(Microsoft.VisualBasic.Left(shortPath, size), AppWinStyle.Hide)
-                End Select
+                Dim batchPath As String = Replace(mp4Path, ".mp4", ".bat")
+                Dim shortPath As String = Space(100)
+                ' The 8.3 short form gives Shell a path without spaces, so it needs no
+                ' quoting; size is the length written into the 100-character buffer.
+                Dim size As Integer = GetShortPathName(batchPath, shortPath, 100)
+                Shell(Microsoft.VisualBasic.Left(shortPath, size), AppWinStyle.Hide)
                 ' Timer5 polls the .progress file once a second from now on.
                 Timer5.Start()
                 Label4.Text = "90% - " & FormatNumber(totalBytes / 1024 / 1024, 2) & " MB of " & FormatNumber(totalBytes / 1024 / 1024, 2) & " MB"
